@@ -129,8 +129,8 @@ Public Class IVIExample
     Sub Readings() 'Makes readings
         Dim i As Long
         Dim j As Integer
-        Dim strChan As String
-        Dim strReading As String
+        Dim strValue As String
+        Dim strTime As String
         Dim month As Integer
         Dim day As Integer
         Dim year As Integer
@@ -174,12 +174,12 @@ Public Class IVIExample
             For j = 1 To CInt(i)
                 ' Each fetched entry needs at least two commas; without one, InStr returns 0, Mid$
                 ' gets a length of -1 and the exception ends the program through the handler.
-                strChan = Mid$(Meas(j - 1), 1, InStr(Meas(j - 1), ",") - 1)
+                strValue = Mid$(Meas(j - 1), 1, InStr(Meas(j - 1), ",") - 1)
                 Meas(j - 1) = Mid(Meas(j - 1), InStr(Meas(j - 1), ",") + 1, Len(Meas(j - 1)))
-                strReading = Mid$(Meas(j - 1), 1, InStr(Meas(j - 1), ",") - 1)
+                strTime = Mid$(Meas(j - 1), 1, InStr(Meas(j - 1), ",") - 1)
                 Meas(j - 1) = Mid(Meas(j - 1), InStr(Meas(j - 1), ",") + 1, Len(Meas(j - 1)))
                 ReturnedData = Meas(j - 1)
-                List1.Items.Add(Str(j) + vbTab + ReturnedData + vbTab + strChan + vbTab + strReading)
+                List1.Items.Add(Str(j) + vbTab + ReturnedData + vbTab + strValue + vbTab + strTime)
             Next
         Catch excep As Exception
             MsgBox(excep.ToString)
