@@ -171,7 +171,7 @@ Public Class IVIExample
             Meas = DataLogger.Measurement.Fetch() 'get all readings
             ' i equals NumRdgs here, as the polling loop only exits on that value; Meas is zero
             ' based, hence j - 1.
-            For j = 1 To CInt(i)
+            For j = 1 To i
                 ' Each fetched entry needs at least two commas; without one, InStr returns 0, Mid$
                 ' gets a length of -1 and the exception ends the program through the handler.
                 strValue = Mid$(Meas(j - 1), 1, InStr(Meas(j - 1), ",") - 1)
