@@ -274,7 +274,7 @@ Public Class Agilent34980AMeasurement
     Public ReadOnly Property ReadingCount As Integer
         Get
             Dim Elapsed As Double = (Date.Now - Started).TotalSeconds
-            Return Scanned.FindAll(Function(Reading) Reading.Due <= Elapsed).Count
+            Return Scanned.Where(Function(Reading) Reading.Due <= Elapsed).Count()
         End Get
     End Property
 
